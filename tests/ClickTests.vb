@@ -14,6 +14,14 @@ Public Class ClickTests
     End Sub
 
     <Test>
+    Public Sub InTheLayoutDesignerAClickDoesNothing()
+        StartHost("Companies")
+        Dim button As New AdvExcelTemplatesIIButton With {.Template = "Quote.xlsx"}
+        Call New ComponentModel.Design.DesignSurface(GetType(Form)).ComponentContainer.Add(button)
+        Assert.AreEqual("", Click(button, LayoutForm(button)))
+    End Sub
+
+    <Test>
     Public Sub VersionIsTheAddInsVersion()
         StartHost("Contacts")
         Assert.AreEqual(Reflection.AssemblyName.GetAssemblyName(PluginsFolder() & "/Fenmelix.AdvancedExcelTemplatesII.DLL").Version.ToString(), New AdvExcelTemplatesIIButton().version)

@@ -42,8 +42,9 @@ Public Class AdvExcelTemplatesIIButton
         'Have to do this because no designer available
         If Not Me.DesignMode Then
 
-            ' The click handler is attached here in code, and only outside design mode, so
-            ' clicking the button on a layout being edited does nothing.
+            ' The click handler is attached here in code. The control is not sited yet, so
+            ' DesignMode is always False here; the click itself checks it, so clicking the button
+            ' on a layout being edited does nothing.
             AddHandler Button1.Click, AddressOf Button_Click
         End If
 
@@ -51,7 +52,7 @@ Public Class AdvExcelTemplatesIIButton
 
     Public Sub Button_Click(sender As Object, e As EventArgs)
 
-        If Not Plugin Is Nothing Then
+        If Not Me.DesignMode AndAlso Not Plugin Is Nothing Then
             Dim aclsButton As Object = Nothing
             Try
                 aclsButton = Plugin.CreateInstance(CLSBUTTON_INSTANCE)
