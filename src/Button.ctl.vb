@@ -18,9 +18,9 @@ Public Class ADEButtonCtl
     End Sub
 
     ''' <summary>
-    ''' A flatbuttonCtl works best when resizing its only child Button1 manually.
+    ''' This control works best when resizing its only child Button1 manually.
     ''' </summary>
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ADEButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The inner button sits at the origin, so copying the control's size makes it fill the
         ' control; without this, resizing on a layout would leave the button at its designer size
         ' of 104 by 32.
